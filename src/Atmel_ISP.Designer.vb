@@ -36,7 +36,7 @@ Partial Class Atmel_ISP
         Me.COM7ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.COM8ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.TrennenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SerialPort1 = New System.IO.Ports.SerialPort(Me.components)
+        Me.SerialPort1 = New ispprog0._1c1.IspSerialPort(Me.components)
         Me.Startbutton = New System.Windows.Forms.Button()
         Me.ComStatus = New System.Windows.Forms.TextBox()
         Me.FlashButton = New System.Windows.Forms.Button()
@@ -398,7 +398,7 @@ Partial Class Atmel_ISP
     Friend WithEvents FlashButton As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Public WithEvents PictureBox2 As System.Windows.Forms.PictureBox
-    Public WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Public WithEvents SerialPort1 As ispprog0._1c1.IspSerialPort
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents FileButton As System.Windows.Forms.Button
