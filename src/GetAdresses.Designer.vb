@@ -38,7 +38,6 @@ Partial Class GetAdresses
         Me.StartBox.Location = New System.Drawing.Point(150, 12)
         Me.StartBox.Name = "StartBox"
         Me.StartBox.Size = New System.Drawing.Size(80, 20)
-        Me.StartBox.Text = "0000"
         '
         'EndLabel
         '
@@ -52,7 +51,6 @@ Partial Class GetAdresses
         Me.EndBox.Location = New System.Drawing.Point(150, 42)
         Me.EndBox.Name = "EndBox"
         Me.EndBox.Size = New System.Drawing.Size(80, 20)
-        Me.EndBox.Text = "00FF"
         '
         'OKButton
         '
