@@ -76,50 +76,80 @@ Public Class Atmel_ISP
 
     Private Sub COM8ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM8ToolStripMenuItem.Click
 
+        On Error GoTo prtnopen
         ' PortName cannot change while the port is open, so the port is closed first. Close on a
         ' closed port does nothing.
         SerialPort1.Close()
         ComStatus.Text = " COM8 - " + baudstring + " Baud - 8 Bit - Parity none"
         SerialPort1.PortName = "COM8"
         SerialPort1.Open()
+        Exit Sub
+
+prtnopen:
+        ComStatus.Text = " nicht verbunden"
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
 
     End Sub
 
     Private Sub COM7ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM7ToolStripMenuItem.Click
 
+        On Error GoTo prtnopen
         SerialPort1.Close()
         ComStatus.Text = " COM7 - " + baudstring + " Baud - 8 Bit - Parity none"
         SerialPort1.PortName = "COM7"
         SerialPort1.Open()
+        Exit Sub
+
+prtnopen:
+        ComStatus.Text = " nicht verbunden"
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
 
     End Sub
 
 
     Private Sub COM6ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM6ToolStripMenuItem.Click
 
+        On Error GoTo prtnopen
         SerialPort1.Close()
         ComStatus.Text = " COM6 - " + baudstring + " Baud - 8 Bit - Parity none"
         SerialPort1.PortName = "COM6"
         SerialPort1.Open()
+        Exit Sub
+
+prtnopen:
+        ComStatus.Text = " nicht verbunden"
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
 
     End Sub
 
     Private Sub COM5ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM5ToolStripMenuItem.Click
 
+        On Error GoTo prtnopen
         SerialPort1.Close()
         ComStatus.Text = " COM5 - " + baudstring + " Baud - 8 Bit - Parity none"
         SerialPort1.PortName = "COM5"
         SerialPort1.Open()
+        Exit Sub
+
+prtnopen:
+        ComStatus.Text = " nicht verbunden"
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
 
     End Sub
 
     Private Sub COM4ToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM4ToolStripMenuItem.Click
 
 
+        On Error GoTo prtnopen
         SerialPort1.Close()
         ComStatus.Text = " COM4 - " + baudstring + " Baud - 8 Bit - Parity none"
         SerialPort1.PortName = "COM4"
         SerialPort1.Open()
+        Exit Sub
+
+prtnopen:
+        ComStatus.Text = " nicht verbunden"
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
 
 
     End Sub
@@ -127,29 +157,47 @@ Public Class Atmel_ISP
     Private Sub COM3ToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM3ToolStripMenuItem.Click
 
 
+        On Error GoTo prtnopen
         SerialPort1.Close()
         ComStatus.Text = " COM3 - " + baudstring + " Baud - 8 Bit - Parity none"
         SerialPort1.PortName = "COM3"
         SerialPort1.Open()
+        Exit Sub
+
+prtnopen:
+        ComStatus.Text = " nicht verbunden"
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
 
     End Sub
 
     Private Sub COM2ToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM2ToolStripMenuItem.Click
 
+        On Error GoTo prtnopen
         SerialPort1.Close()
         ComStatus.Text = " COM2 - " + baudstring + " Baud - 8 Bit - Parity none"
         SerialPort1.PortName = "COM2"
         SerialPort1.Open()
+        Exit Sub
+
+prtnopen:
+        ComStatus.Text = " nicht verbunden"
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
 
     End Sub
 
 
     Private Sub COM1ToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COM1ToolStripMenuItem.Click
 
+        On Error GoTo prtnopen
         SerialPort1.Close()
         ComStatus.Text = " COM1 - " + baudstring + " Baud - 8 Bit - Parity none"
         SerialPort1.PortName = "COM1"
         SerialPort1.Open()
+        Exit Sub
+
+prtnopen:
+        ComStatus.Text = " nicht verbunden"
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
 
     End Sub
 
@@ -357,8 +405,8 @@ prtnopen:
         Dim index As Integer
         Dim asciistring As String = ""
 
-        ' Lines not starting with ":" are skipped. An empty line makes Substring throw.
-        If s.Substring(0, 1) = ":" Then
+        ' Lines not starting with ":" are skipped, empty lines too.
+        If s.StartsWith(":") Then
 
             ' Cells are the bytes between ":" and the checksum: the length minus the colon and the
             ' two checksum characters, halved. Example: a 17-character line gives 7 cells, which
@@ -653,6 +701,8 @@ prtnopen:
         If IsComPortOpen() = False Then
             Exit Sub
         End If
+        ' A reply missing for ReadTimeout jumps to the message.
+        On Error GoTo prtnopen
         SerialPort1.ReceivedBytesThreshold = 10
         SerialPort1.ReadTimeout = 1000
 
@@ -719,11 +769,14 @@ prtnopen:
         ProgressBar1.Step = 1
         ProgressBar1.ForeColor() = Color.Green
 
-        ' Waits for laenge * 2 characters, where laenge now includes the end address. The loop
-        ' ends only when that many characters are buffered.
+        ' Waits for laenge * 2 characters, where laenge now includes the end address. When no
+        ' new character comes for ReadTimeout, the rest is dropped and the read ends as a timeout.
+        Dim t As Long = Date.Now.Ticks
         While anzzb < laenge * 2
+            If SerialPort1.BytesToRead > anzzb Then t = Date.Now.Ticks
             anzzb = SerialPort1.BytesToRead
             If anzzb > 0 Then ProgressBar1.Value = anzzb
+            If Date.Now.Ticks - t > SerialPort1.ReadTimeout * 10000 Then SerialPort1.DiscardInBuffer() : Throw New TimeoutException()
         End While
         SerialPort1.Read(chararray, 0, anzzb)
 
@@ -767,6 +820,10 @@ prtnopen:
         scrolltobottombuffer()
         ' Allows saving in writehexfilebutton_Click.
         bufferempty = False
+        Exit Sub
+
+prtnopen:
+        StatusMeldung("Fehler in RS-232:", "COM Port nicht verbunden oder nicht vorhanden", "RS-232")
     End Sub
 
 
@@ -806,7 +863,7 @@ prtnopen:
 
         'speicher/progressbar initialisieren
         ProgressBar1.Minimum = 1
-        ProgressBar1.Maximum = anzHexBytes
+        ProgressBar1.Maximum = anzHexBytes + 1
         ProgressBar1.Value = 1
         ProgressBar1.Step = 1
 
@@ -827,6 +884,9 @@ prtnopen:
                     objReader.Close()   'close the file
                 End Using
             End If
+        Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show("Fehler " + ex.Message)
+            Exit Sub
         Finally
         End Try
 
@@ -869,7 +929,7 @@ prtnopen:
 
                     While Not z Is Nothing And eindeutigdone = False ' ausführen bis ende oder stop-code
 
-                        If z.Substring(0, 1) = ":" Then
+                        If z.StartsWith(":") Then
                             If z.Substring(7, 2) = "00" Then
 
                                 AddHexText(z)
@@ -939,7 +999,7 @@ prtnopen:
 
                                 fehleranz = fehleranz + status
                             Else
-                                If z.Substring(7, 2) = "00" Then
+                                If z.Substring(7, 2) = "01" Then
                                     eindeutigdone = True ' code fertig bearbeitet, stop byte gefunden
                                 End If
                             End If
@@ -1051,6 +1111,8 @@ prtnopen:
         SerialPort1.ReadBufferSize = 65536
         ' Matches the 57600 in baudstring shown in the status text.
         SerialPort1.BaudRate = 57600
+        ' Until readcontroller or flashen set their own, a missing reply ends a read after 1 s.
+        SerialPort1.ReadTimeout = 1000
         bufferempty = True
     End Sub
 
@@ -1091,9 +1153,9 @@ prtnopen:
 
         result = MessageBox.Show(message, caption, buttons)
 
+        On Error GoTo prtnopen
         If result = DialogResult.Yes Then
 
-            On Error GoTo prtnopen
             SerialPort1.ReceivedBytesThreshold = 1
             s = "1"
             SerialPort1.Write(s, 0, 1)
@@ -1119,9 +1181,9 @@ prtnopen:
         Dim inhalt As Byte
 
         If BoxTestBye.Text <> "" Then
-            ' Val stops at the first non-hex character, so "G" gives 0 and then "00". A value
-            ' above FF does not fit the Byte and throws an OverflowException.
-            inhalt = Val("&H" + BoxTestBye.Text)
+            ' Val stops at the first non-hex character, so "G" gives 0 and then "00". Only the
+            ' low byte of a value above FF is kept, e.g. "1FF" gives "FF".
+            inhalt = Val("&H" + BoxTestBye.Text) And &HFF
             ' Always two uppercase digits, e.g. "a" gives "0A". WriteTestISP's fixed byte count
             ' relies on this.
             ByeTestProg = dez2hex(inhalt)

@@ -2,6 +2,7 @@
 ' not the device's firmware: it speaks the device's ASCII commands on standard input and output
 ' (tied to a pseudo-terminal by socat, see device.sh) and keeps a flash memory of its own.
 ' Arguments: the chip ID that "8" answers (default 69) and the memory size in bytes (default 8192).
+' A read ("7") answers only for addresses inside the memory.
 Imports System.IO
 
 Module IspDevice
@@ -67,7 +68,7 @@ Module IspDevice
                 Case AscW("7")
                     Dim sb As New Text.StringBuilder()
                     For a As Integer = address To address + count - 1
-                        sb.Append(If(a < memory.Length, memory(a), &HFF).ToString("X2"))
+                        If a < memory.Length Then sb.Append(memory(a).ToString("X2"))
                     Next
                     Send(sb.ToString())
             End Select
