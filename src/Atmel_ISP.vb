@@ -365,7 +365,7 @@ prtnopen:
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Startbutton.Click
+    Private Sub Startbutton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Startbutton.Click
 
         Dim caption As String = "Warnung"
         Dim message As String = "Ein evtl. bestehendes Programm im Controller wird überschrieben" + vbLf + vbCr + "Wollen Sie das wirklich?"
@@ -532,11 +532,11 @@ prtnopen:
         Dim x As Integer
         Dim line As Integer
         Dim pruefbyte As String
-        Dim form2 As String
-        Dim SeiteWertAdd As Integer
+        Dim bytecount As String
+        Dim recordadr As Integer
         Dim sum As Integer
-        Dim AddWert As Integer
-        Dim recflag As Byte = 0
+        Dim adresse As Integer
+        Dim checksum As Byte = 0
         intelhexstring = ""
         Dim intelhexline As String
         Dim intelhexadrword As String
@@ -546,14 +546,14 @@ prtnopen:
 
 
         line = 0
-        AddWert = readstartadress
-        SeiteWertAdd = AddWert
+        adresse = readstartadress
+        recordadr = adresse
 
-        intelhexadrword = Hex(AddWert)
+        intelhexadrword = Hex(adresse)
         While intelhexadrword.Length < 4
             intelhexadrword = "0" + intelhexadrword
         End While
-        recflag = 0
+        checksum = 0
 
         ' Steps two characters per byte over bufferlength + 1 bytes, because the end address is
         ' inclusive. Example: start 0000h and end 001Fh give bufferlength 31 and 32 bytes, which
@@ -562,55 +562,55 @@ prtnopen:
             intelhexdata += chararray(x) + chararray(x + 1)
             zellenwert = Val("&h" + chararray(x) + chararray(x + 1))
 
-            sum = recflag
-            recflag = Val((zellenwert + sum) And &HFF)
+            sum = checksum
+            checksum = Val((zellenwert + sum) And &HFF)
             line = line + 1
-            AddWert = AddWert + 1
+            adresse = adresse + 1
 
             If line = 16 Then
 
-                form2 = Hex(line)
-                While form2.Length < 2
-                    form2 = "0" + form2
+                bytecount = Hex(line)
+                While bytecount.Length < 2
+                    bytecount = "0" + bytecount
                 End While
 
 
-                sum = recflag
-                ' Checksum covers count, address high byte (SeiteWertAdd \ 256), address low byte
+                sum = checksum
+                ' Checksum covers count, address high byte (recordadr \ 256), address low byte
                 ' and the data sum. Type 00 adds nothing. Example: a 16-byte record at 0130h adds
                 ' 10h + 01h + 30h.
-                recflag = Val((line + (SeiteWertAdd \ 256) + (SeiteWertAdd And &HFF) + sum) And &HFF)
-                ' SeiteWertAdd holds the start address of the record being filled, because AddWert
+                checksum = Val((line + (recordadr \ 256) + (recordadr And &HFF) + sum) And &HFF)
+                ' recordadr holds the start address of the record being filled, because adresse
                 ' has already moved past its 16th byte.
-                SeiteWertAdd = AddWert
+                recordadr = adresse
 
 
                 'checksummen berechnung
                 ' Genügt ein 8-Bit-Rahmen, das Zweierkomplement
-                recflag = Not recflag
+                checksum = Not checksum
 
                 ' Not of a zero sum is 255. Adding one would give 256, which dez2hex cannot take,
                 ' so 00 is written directly.
-                If recflag = 255 Then 'checksumme ist immer ohne bit 9
+                If checksum = 255 Then 'checksumme ist immer ohne bit 9
                     pruefbyte = "00"
                 Else 'Else deshalb, weil bei byte mit wert FF nichts im feld für 1/2k schritt stehen bleibt und erst ab kommt
-                    pruefbyte = dez2hex(recflag + 1)
+                    pruefbyte = dez2hex(checksum + 1)
                 End If
 
 
-                intelhexline = ":" + form2 + intelhexadrword + "00" + intelhexdata + pruefbyte + vbCrLf
+                intelhexline = ":" + bytecount + intelhexadrword + "00" + intelhexdata + pruefbyte + vbCrLf
                 intelhexstring += intelhexline
                 intelhexline = ""
                 intelhexdata = ""
 
-                intelhexadrword = Hex(AddWert)
+                intelhexadrword = Hex(adresse)
                 While intelhexadrword.Length < 4
                     intelhexadrword = "0" + intelhexadrword
                 End While
 
 
                 line = 0
-                recflag = 0
+                checksum = 0
             End If
         Next
 
@@ -618,25 +618,25 @@ prtnopen:
         ' multiple of 16 the data string is empty here and no extra record is written.
         If intelhexdata <> "" Then
 
-            form2 = Hex(line)
-            While form2.Length < 2
-                form2 = "0" + form2
+            bytecount = Hex(line)
+            While bytecount.Length < 2
+                bytecount = "0" + bytecount
             End While
-            sum = recflag
-            recflag = Val((line + (SeiteWertAdd \ 256) + (SeiteWertAdd And &HFF) + sum) And &HFF)
+            sum = checksum
+            checksum = Val((line + (recordadr \ 256) + (recordadr And &HFF) + sum) And &HFF)
 
             'checksummen berechnung
             ' Genügt ein 8-Bit-Rahmen, das Zweierkomplement
-            recflag = Not recflag
+            checksum = Not checksum
 
-            If recflag = 255 Then 'checksumme ist immer ohne bit 9
+            If checksum = 255 Then 'checksumme ist immer ohne bit 9
                 pruefbyte = "00"
             Else 'Else deshalb, weil bei byte mit wert FF nichts im feld für 1/2k schritt stehen bleibt und erst ab kommt
-                pruefbyte = dez2hex(recflag + 1)
+                pruefbyte = dez2hex(checksum + 1)
             End If
 
 
-            intelhexline = ":" + form2 + intelhexadrword + "00" + intelhexdata + pruefbyte + vbCrLf
+            intelhexline = ":" + bytecount + intelhexadrword + "00" + intelhexdata + pruefbyte + vbCrLf
             intelhexstring += intelhexline
 
         End If
@@ -646,11 +646,11 @@ prtnopen:
 
         BufferBox.Text = intelhexstring
 
-        recflag = Val((zellenwert + sum) And &HFF)
-        If recflag = 255 Then 'checksumme ist immer ohne bit 9
+        checksum = Val((zellenwert + sum) And &HFF)
+        If checksum = 255 Then 'checksumme ist immer ohne bit 9
             pruefbyte = "00"
         Else 'Else deshalb, weil bei byte mit wert FF nichts im feld für 1/2k schritt stehen bleibt und erst ab kommt
-            pruefbyte = dez2hex(recflag + 1)
+            pruefbyte = dez2hex(checksum + 1)
         End If
 
     End Sub
@@ -658,13 +658,13 @@ prtnopen:
     Private Sub readcontroller()
 
         Dim wert As Byte
-        Dim lowadrword As String
-        Dim highadrword As String
-        Dim lowbytescnt As String
+        Dim startadrword As String
+        Dim endadrword As String
+        Dim bytescntword As String
         Dim zellenwert As Integer
-        Dim address As String
+        Dim befehl As String
         Dim laenge As Integer
-        Dim anzzb As Integer
+        Dim anzzeichen As Integer
         Dim asciistring As String
         Dim nr As Integer
         Dim i As Integer
@@ -688,13 +688,13 @@ prtnopen:
 
         ' gethexword pads to four digits, and the two-character Substring calls below rely on
         ' that. Addresses above FFFFh would give more digits.
-        lowadrword = gethexword(readstartadress)
-        highadrword = gethexword(readendadress)
-        lowbytescnt = gethexword(laenge)
+        startadrword = gethexword(readstartadress)
+        endadrword = gethexword(readendadress)
+        bytescntword = gethexword(laenge)
         BufferBox.Text = ""  'Pufferinhalt löschen
         AddBufferText("MCU         : " + RealMCUTyp.Text)
-        AddBufferText("Startadresse: " + lowadrword + "h")
-        AddBufferText("Endadresse  : " + highadrword + "h")
+        AddBufferText("Startadresse: " + startadrword + "h")
+        AddBufferText("Endadresse  : " + endadrword + "h")
         AddBufferText(vbCrLf + "Lese Microcontroller... ")
         BufferBox.Update()
 
@@ -710,19 +710,19 @@ prtnopen:
         ' sende highadress & quittugbyte lesen
         'sende datenbytecounts
 
-        address = "2"
+        befehl = "2"
         ' Command "2" sets the address, high byte then low byte, each as two hex characters. Each
         ' byte is answered with two characters, echo and sync, which are read and discarded.
-        SerialPort1.Write(address, 0, 1)
+        SerialPort1.Write(befehl, 0, 1)
         delay(DTime_hi)
 
-        SerialPort1.Write(lowadrword.Substring(0, 2))
+        SerialPort1.Write(startadrword.Substring(0, 2))
         delay(DTime_med)
         wert = SerialPort1.ReadChar()
         wert = SerialPort1.ReadChar()
         ' empfangswerte eliminieren
 
-        SerialPort1.Write(lowadrword.Substring(2, 2))
+        SerialPort1.Write(startadrword.Substring(2, 2))
         delay(DTime_med)
         wert = SerialPort1.ReadChar()
         wert = SerialPort1.ReadChar()
@@ -730,18 +730,18 @@ prtnopen:
 
         'lowadress gesetzt
 
-        address = "3"
+        befehl = "3"
         ' Command "3" sets the byte count the same way, high byte first.
-        SerialPort1.Write(address, 0, 1)
+        SerialPort1.Write(befehl, 0, 1)
         delay(DTime_hi)
 
-        SerialPort1.Write(lowbytescnt.Substring(0, 2))
+        SerialPort1.Write(bytescntword.Substring(0, 2))
         delay(DTime_med)
         wert = SerialPort1.ReadChar() 'dataecho byte1
         wert = SerialPort1.ReadChar() 'sync pattern
         delay(DTime_med)
 
-        SerialPort1.Write(lowbytescnt.Substring(2, 2))
+        SerialPort1.Write(bytescntword.Substring(2, 2))
         wert = SerialPort1.ReadChar()
         wert = SerialPort1.ReadChar()
         delay(DTime_med)
@@ -752,10 +752,10 @@ prtnopen:
         SerialPort1.DiscardInBuffer()
 
         'hexcode einlesen
-        address = "7"
+        befehl = "7"
         delay(DTime_med)
         ' Command "7" starts the read-back, and each byte arrives as two hex characters.
-        SerialPort1.Write(address, 0, 1)
+        SerialPort1.Write(befehl, 0, 1)
         AddBufferText("")
 
 
@@ -772,13 +772,13 @@ prtnopen:
         ' Waits for laenge * 2 characters, where laenge now includes the end address. When no
         ' new character comes for ReadTimeout, the rest is dropped and the read ends as a timeout.
         Dim t As Long = Date.Now.Ticks
-        While anzzb < laenge * 2
-            If SerialPort1.BytesToRead > anzzb Then t = Date.Now.Ticks
-            anzzb = SerialPort1.BytesToRead
-            If anzzb > 0 Then ProgressBar1.Value = anzzb
+        While anzzeichen < laenge * 2
+            If SerialPort1.BytesToRead > anzzeichen Then t = Date.Now.Ticks
+            anzzeichen = SerialPort1.BytesToRead
+            If anzzeichen > 0 Then ProgressBar1.Value = anzzeichen
             If Date.Now.Ticks - t > SerialPort1.ReadTimeout * 10000 Then SerialPort1.DiscardInBuffer() : Throw New TimeoutException()
         End While
-        SerialPort1.Read(chararray, 0, anzzb)
+        SerialPort1.Read(chararray, 0, anzzeichen)
 
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''
         'ausgabe formatieren...
@@ -789,7 +789,7 @@ prtnopen:
         pufferstring += "----------------------------------------------------------"
         pufferstring = pufferstring + vbCrLf + gethexword(nr) + ": "
 
-        For i = 0 To anzzb - 1
+        For i = 0 To anzzeichen - 1
 
             ' Every 32 characters are one row of 16 bytes. At each row boundary the ASCII column
             ' of the previous row is appended and the address advances by 16. The last row gets no
@@ -833,14 +833,14 @@ prtnopen:
     ''' </summary>
     Private Sub flashen()
 
-        Dim datbyte As Decimal
+        Dim startzeit As Decimal
         Dim ix As Integer
         Dim anzBytes As Integer
-        Dim axx As Byte
+        Dim datenindex As Byte
         Dim daten As Char
-        Dim eindeutigdone As Boolean
+        Dim stopgefunden As Boolean
         Dim grenze As Integer = 11   '16 bytes bei zeilenanfang+checksumme
-        Dim status As Integer
+        Dim zeilenfehler As Integer
         Dim gesamtbytes As Integer
         Dim fehlerdbl As Double
         Dim fehleranz As Integer
@@ -849,8 +849,8 @@ prtnopen:
         Dim dStream As Stream = Nothing 'definieren
 
 
-        eindeutigdone = False
-        status = 0
+        stopgefunden = False
+        zeilenfehler = 0
         gesamtbytes = 0
         fehlerdbl = 0
         fehleranz = 0
@@ -918,7 +918,7 @@ prtnopen:
                     delay(DTime_hi)
                     delay(DTime_hi)
 
-                    datbyte = DateAndTime.Timer
+                    startzeit = DateAndTime.Timer
 
                     AddHexText("Start Flashvorgang")
                     AddHexText("Datenbytes gesamt: " + Str(anzHexBytes))
@@ -927,7 +927,7 @@ prtnopen:
                     fehlerdbl = 0
                     fehleranz = 0
 
-                    While Not z Is Nothing And eindeutigdone = False ' ausführen bis ende oder stop-code
+                    While Not z Is Nothing And stopgefunden = False ' ausführen bis ende oder stop-code
 
                         If z.StartsWith(":") Then
                             If z.Substring(7, 2) = "00" Then
@@ -969,27 +969,27 @@ prtnopen:
                                 ' characters, and one reply character per byte is read.
                                 befehl = "6"
                                 SerialPort1.Write(befehl, 0, 1)
-                                status = 0
+                                zeilenfehler = 0
 
                                 '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                                 ' lesen
                                 '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-                                For axx = 0 To (z.Length - 11) / 2 - 1 Step +1
+                                For datenindex = 0 To (z.Length - 11) / 2 - 1 Step +1
 
                                     ' Data length is the line length minus 11 characters (colon,
                                     ' count, address, type, checksum), halved. Example: 43
                                     ' characters give 16 bytes.
-                                    daten = z.Substring(9 + (axx * 2), 1)
+                                    daten = z.Substring(9 + (datenindex * 2), 1)
                                     SerialPort1.Write(daten)
-                                    daten = z.Substring(10 + (axx * 2), 1)
+                                    daten = z.Substring(10 + (datenindex * 2), 1)
                                     SerialPort1.Write(daten)
 
                                     SerialPort1.DiscardOutBuffer()
                                     anzBytes = SerialPort1.ReadChar
 
                                     If Chr(anzBytes) = "E" Then ' Fehler!!!!
-                                        status = status + 1
+                                        zeilenfehler = zeilenfehler + 1
                                         fehlerdbl = fehlerdbl + 1.0
                                     End If
                                     gesamtbytes = gesamtbytes + 1
@@ -997,10 +997,10 @@ prtnopen:
 
                                 Next
 
-                                fehleranz = fehleranz + status
+                                fehleranz = fehleranz + zeilenfehler
                             Else
                                 If z.Substring(7, 2) = "01" Then
-                                    eindeutigdone = True ' code fertig bearbeitet, stop byte gefunden
+                                    stopgefunden = True ' code fertig bearbeitet, stop byte gefunden
                                 End If
                             End If
                         End If
@@ -1027,8 +1027,8 @@ prtnopen:
             ProgressBar1.Value = 1
             ' Timer counts seconds since midnight. The difference is rounded to hundredths, e.g.
             ' 12.3456 gives 12.35.
-            datbyte = Math.Round((DateAndTime.Timer - datbyte) * 100) / 100
-            dauertext = Str(datbyte)
+            startzeit = Math.Round((DateAndTime.Timer - startzeit) * 100) / 100
+            dauertext = Str(startzeit)
             AddHexText("Dauer Flashvorgang: " + dauertext + " sek")
 
             'lockbit setzen nach flashen
