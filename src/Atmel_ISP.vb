@@ -236,12 +236,10 @@ prtnopen:
         On Error GoTo prtnopen
         Dim s As String = "8"
         Dim mcu As String = ""
-        Dim buchstabe As Char
 
         SerialPort1.Write(s, 0, 1)
 
-        buchstabe = ChrW(SerialPort1.ReadChar)
-        mcu = buchstabe
+        mcu = ChrW(SerialPort1.ReadChar)
         mcu = mcu + ChrW(SerialPort1.ReadChar)
         s = "4"
         SerialPort1.Write(s, 0, 1)
@@ -281,7 +279,6 @@ prtnopen:
         Dim rec1 As Byte = 0
         Dim founderror As Integer
         Dim s As String
-        Dim mcu As String = ""
 
         founderror = 0
 
@@ -438,9 +435,8 @@ prtnopen:
                 ' addiere checksumme
                 sum = checksum
 
-                ' Running byte sum modulo 256 over all cells. The mask keeps the Double from Val
-                ' inside the Byte range.
-                checksum = Val((zellenwert + sum) And &HFF)
+                ' Running byte sum modulo 256 over all cells.
+                checksum = (zellenwert + sum) And &HFF
 
                 If visable Then fensterinhalt += zellenstring
 
@@ -563,7 +559,7 @@ prtnopen:
             zellenwert = Val("&h" + chararray(x) + chararray(x + 1))
 
             sum = checksum
-            checksum = Val((zellenwert + sum) And &HFF)
+            checksum = (zellenwert + sum) And &HFF
             line = line + 1
             adresse = adresse + 1
 
@@ -579,7 +575,7 @@ prtnopen:
                 ' Checksum covers count, address high byte (recordadr \ 256), address low byte
                 ' and the data sum. Type 00 adds nothing. Example: a 16-byte record at 0130h adds
                 ' 10h + 01h + 30h.
-                checksum = Val((line + (recordadr \ 256) + (recordadr And &HFF) + sum) And &HFF)
+                checksum = (line + (recordadr \ 256) + (recordadr And &HFF) + sum) And &HFF
                 ' recordadr holds the start address of the record being filled, because adresse
                 ' has already moved past its 16th byte.
                 recordadr = adresse
@@ -623,7 +619,7 @@ prtnopen:
                 bytecount = "0" + bytecount
             End While
             sum = checksum
-            checksum = Val((line + (recordadr \ 256) + (recordadr And &HFF) + sum) And &HFF)
+            checksum = (line + (recordadr \ 256) + (recordadr And &HFF) + sum) And &HFF
 
             'checksummen berechnung
             ' Genügt ein 8-Bit-Rahmen, das Zweierkomplement
@@ -646,7 +642,7 @@ prtnopen:
 
         BufferBox.Text = intelhexstring
 
-        checksum = Val((zellenwert + sum) And &HFF)
+        checksum = (zellenwert + sum) And &HFF
         If checksum = 255 Then 'checksumme ist immer ohne bit 9
             pruefbyte = "00"
         Else 'Else deshalb, weil bei byte mit wert FF nichts im feld für 1/2k schritt stehen bleibt und erst ab kommt
@@ -767,7 +763,7 @@ prtnopen:
         ProgressBar1.Maximum = laenge * 2
         ProgressBar1.Value = 1
         ProgressBar1.Step = 1
-        ProgressBar1.ForeColor() = Color.Green
+        ProgressBar1.ForeColor = Color.Green
 
         ' Waits for laenge * 2 characters, where laenge now includes the end address. When no
         ' new character comes for ReadTimeout, the rest is dropped and the read ends as a timeout.
@@ -814,7 +810,7 @@ prtnopen:
         Next
 
         AddBufferText(pufferstring)
-        ProgressBar1.ForeColor() = Color.Blue
+        ProgressBar1.ForeColor = Color.Blue
         ProgressBar1.Value = 1
 
         scrolltobottombuffer()
@@ -842,17 +838,14 @@ prtnopen:
         Dim grenze As Integer = 11   '16 bytes bei zeilenanfang+checksumme
         Dim zeilenfehler As Integer
         Dim gesamtbytes As Integer
-        Dim fehlerdbl As Double
         Dim fehleranz As Integer
         Dim dauertext As String
         Dim befehl As String
-        Dim dStream As Stream = Nothing 'definieren
 
 
         stopgefunden = False
         zeilenfehler = 0
         gesamtbytes = 0
-        fehlerdbl = 0
         fehleranz = 0
 
 
@@ -879,7 +872,6 @@ prtnopen:
                     While Not x Is Nothing 'bis EOF einzeln aus file lesen
                         SeparateString(x, False) 'x zerlegen
                         x = objReader.ReadLine()
-                        ix = ix + 1
                     End While
                     objReader.Close()   'close the file
                 End Using
@@ -924,7 +916,6 @@ prtnopen:
                     AddHexText("Datenbytes gesamt: " + Str(anzHexBytes))
 
                     z = objReader.ReadLine()  'lese aktuelle zeile
-                    fehlerdbl = 0
                     fehleranz = 0
 
                     While Not z Is Nothing And stopgefunden = False ' ausführen bis ende oder stop-code
@@ -975,7 +966,7 @@ prtnopen:
                                 ' lesen
                                 '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-                                For datenindex = 0 To (z.Length - 11) / 2 - 1 Step +1
+                                For datenindex = 0 To (z.Length - 11) / 2 - 1
 
                                     ' Data length is the line length minus 11 characters (colon,
                                     ' count, address, type, checksum), halved. Example: 43
@@ -990,7 +981,6 @@ prtnopen:
 
                                     If Chr(anzBytes) = "E" Then ' Fehler!!!!
                                         zeilenfehler = zeilenfehler + 1
-                                        fehlerdbl = fehlerdbl + 1.0
                                     End If
                                     gesamtbytes = gesamtbytes + 1
                                     ProgressBar1.PerformStep()
@@ -1018,7 +1008,6 @@ prtnopen:
         Finally
 
             ' gib im form den aktuellen daten/titel aus
-            If Not dStream Is Nothing Then dStream.Close()
             AddHexText("-------------------------------------------")
             AddHexText("MCU               :  " + RealMCUTyp.Text)
             AddHexText("Fehler gesamt     : " + Str(fehleranz))
@@ -1050,7 +1039,6 @@ prtnopen:
 
         Dim fstream As Stream = Nothing
         Dim openDialog As New OpenFileDialog()
-        Dim ix As Integer = 0
 
         openDialog.InitialDirectory = aktpath
         openDialog.Filter = "HEX files (*.HEX)|*.hex|HEX files (*.IHX)|*.ihx|All files (*.*)|*.*"
@@ -1080,7 +1068,6 @@ prtnopen:
                         While Not x Is Nothing 'bis EOF einzeln aus file lesen
                             SeparateString(x, True) 'x zerlegen
                             x = objReader.ReadLine()
-                            ix = ix + 1
                         End While
 
                         objReader.Close()   'close the file
