@@ -221,7 +221,7 @@ prtnopen:
         s1 = dt.Ticks
         Do
             dt = Date.Now
-        Loop Until dt.Ticks - s1 > w * 10000
+        Loop Until dt.Ticks - s1 > w * TimeSpan.TicksPerMillisecond
 
     End Sub
 
@@ -772,7 +772,7 @@ prtnopen:
             If SerialPort1.BytesToRead > anzzeichen Then t = Date.Now.Ticks
             anzzeichen = SerialPort1.BytesToRead
             If anzzeichen > 0 Then ProgressBar1.Value = anzzeichen
-            If Date.Now.Ticks - t > SerialPort1.ReadTimeout * 10000 Then SerialPort1.DiscardInBuffer() : Throw New TimeoutException()
+            If Date.Now.Ticks - t > SerialPort1.ReadTimeout * TimeSpan.TicksPerMillisecond Then SerialPort1.DiscardInBuffer() : Throw New TimeoutException()
         End While
         SerialPort1.Read(chararray, 0, anzzeichen)
 
@@ -966,7 +966,7 @@ prtnopen:
                                 ' lesen
                                 '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-                                For datenindex = 0 To (z.Length - 11) / 2 - 1
+                                For datenindex = 0 To (z.Length - grenze) / 2 - 1
 
                                     ' Data length is the line length minus 11 characters (colon,
                                     ' count, address, type, checksum), halved. Example: 43
