@@ -824,8 +824,8 @@ prtnopen:
 
 
     ''' <summary>
-    ''' Erases the chip, sends every type 00 record of the current file, and counts bytes the
-    ''' programmer answers with "E". With no file chosen nothing is erased or written.
+    ''' Erases the chip, sends each type 00 record up to the end-of-file record, and counts bytes
+    ''' the programmer answers with "E". With no file chosen nothing is erased or written.
     ''' </summary>
     Private Sub flashen()
 
